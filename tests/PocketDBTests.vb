@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Reflection
-Imports PocketDB410
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Each test drives a shown PocketDB form as its user does. The dialogs a step opens are answered
