@@ -86,7 +86,8 @@ Public Class PocketDBTests
         Raise(f.DataGrid1, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
-    Private Sub Search(column As String, op As String, text As String, item As MenuItem)
+    ' item is the menu item or the "..." button that starts the search.
+    Private Sub Search(column As String, op As String, text As String, item As Object)
         f.ComboBox1.SelectedItem = column
         f.ComboBox2.SelectedItem = op
         f.TextBox1.Text = text
@@ -181,10 +182,7 @@ Public Class PocketDBTests
         Search("Name", "Like", "b", f.MenuItem24)
         Assert.Equal({"00001", "00003"}, {f.DataGrid1.Item(0, 0), f.DataGrid1.Item(1, 0)})
         Assert.Equal("[Name] Like '*b*'　件数：2" & vbCrLf, f.TextBox3.Text)
-        f.ComboBox2.SelectedItem = ">"
-        f.TextBox1.Text = "25"
-        f.ComboBox1.SelectedItem = "Age*"
-        f.Button1.PerformClick()
+        Search("Age*", ">", "25", f.Button1)
         Assert.Equal("[Age*] > 25　件数：2" & vbCrLf, f.TextBox3.Text)
     End Sub
 
