@@ -201,13 +201,14 @@ license_err:
                         ' Text that is not a number in a numeric column is not stored, so the cell
                         ' stays DBNull.
                         If IsNumeric(datafld) Then
-                            datarow(header(datacount)) = Val(datafld)
+                            datarow(header(datacount)) = CDbl(datafld)
                         End If
                     Else
                         datarow(header(datacount)) = datafld
                     End If
                 End If
-            Loop Until csvline = vbCr
+                ' Fields beyond the header's count are not read.
+            Loop Until csvline = vbCr Or datacount = headercount
             If datarow(header(1)) = "" Then Exit Do
             ' Short lines get "" for their missing text columns; missing numeric columns stay
             ' DBNull.
@@ -266,6 +267,9 @@ license_err:
         'ファイル読み込みエラー
 FileOpen_err:
         Cursor.Current = System.Windows.Forms.Cursors.Default
+        ' The file is closed, and the grid shows the rows read so far, not the table cleared above.
+        If Not r Is Nothing Then r.Close()
+        DataGrid1.DataSource = dtTable
         Dim msg As String
         Dim mstyle As MsgBoxStyle
         Dim mtitle As String

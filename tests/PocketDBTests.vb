@@ -121,12 +121,13 @@ Public Class PocketDBTests
 
     <Fact>
     Sub OpenPadsKeysAndLeavesBadOrMissingFieldsEmpty()
-        Open(Data("twice.csv", "ID,Name", "1,a", "1,b"))
-        Assert.Equal("FileOpen", seen.Last())
-        Open(Data("rules.csv", "ID,Age*,Town", "12a,old", "abc,3,x"))
+        Open(Data("rules.csv", "ID,Age*,Town", "12a,old", "abc,3,x,extra"))
         Assert.Equal({"00012", "00000"}, {f.DataGrid1.Item(0, 0), f.DataGrid1.Item(1, 0)})
         Assert.True(IsDBNull(f.DataGrid1.Item(0, 1)))
         Assert.Equal("", f.DataGrid1.Item(0, 2))
+        Open(Data("twice.csv", "ID,Name", "1,a", "1,b"))
+        Assert.Equal("FileOpen", seen.Last())
+        Data("twice.csv", "ID")
     End Sub
 
     <Fact>
