@@ -351,6 +351,7 @@ Save_err:
         mstyle = MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1
         mtitle = "FileSave"
         MsgBox(msg, mstyle, mtitle)
+        If Not r Is Nothing Then r.Close()
         ProgressBar1.Visible = False
 
     End Sub
@@ -361,6 +362,7 @@ Save_err:
 
         Dim csvline As String
         Dim r As StreamWriter
+        Dim sfname As String
 
         searchfilter = ""
         TextBox1.Text = ""
@@ -377,14 +379,12 @@ Save_err:
                 bools = False
         End Select
 
-        ofname = SaveFileName(bools)
-        If ofname <> "" Then
+        sfname = SaveFileName(bools)
+        If sfname <> "" Then
 
-            ' The chosen file's extension decides the separator for the new file. Any other
-            ' extension returns without writing.
-            sepmoji = LCase(Microsoft.VisualBasic.Right(ofname, 3))
-
-            Select Case sepmoji
+            ' The chosen file's extension decides the separator for the new file, which then
+            ' becomes the loaded file. Any other extension returns without writing or changing them.
+            Select Case LCase(Microsoft.VisualBasic.Right(sfname, 3))
                 Case "txt"
                     sepmoji = vbTab
                 Case "csv"
@@ -392,9 +392,11 @@ Save_err:
                 Case Else
                     Exit Sub
             End Select
+            ofname = sfname
 
             Refresh()
 
+            On Error GoTo Save_err
             r = New StreamWriter(ofname, False, System.Text.Encoding.Default)
 
             For f = 1 To headercount
@@ -421,6 +423,12 @@ Save_err:
             ProgressBar1.Visible = False
 
         End If
+        Exit Sub
+
+Save_err:
+        MsgBox("エラーが発生しました", MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1, "FileSave")
+        If Not r Is Nothing Then r.Close()
+        ProgressBar1.Visible = False
 
     End Sub
 
