@@ -224,6 +224,7 @@ Partial Class PocketDB
         '
         'MenuItem28
         '
+        Me.MenuItem28.Enabled = False
         Me.MenuItem28.Text = "データ型の変更"
         '
         'MenuItem27

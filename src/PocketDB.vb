@@ -241,6 +241,7 @@ license_err:
         MenuItem3.Enabled = True
         MenuItem6.Enabled = True
         MenuItem7.Enabled = True
+        MenuItem28.Enabled = (headercount > 1)
 
         ' Save and Save as are enabled only when the key has lifted the limit.
         If IDmax = 99999 Then
@@ -644,9 +645,8 @@ pst_err:
 
         On Error GoTo add_err
         datarow = dtTable.NewRow()
-        ' The new key is the last shown row's key plus 1: "00041" gives "00042". The view was
-        ' reset just above, so no filter hides that row.
-        datarow(header(1)) = Format(DataGrid1.Item(dtTable.Rows.Count - 1, 0) + 1, "00000")
+        ' The new key is the highest key plus 1: "00041" gives "00042".
+        datarow(header(1)) = Format(dtTable.Compute("Max([" & header(1) & "])", "") + 1, "00000")
         For i = 2 To headercount
             If numericflag(i) Then
                 datarow(header(i)) = System.DBNull.Value
@@ -728,13 +728,13 @@ del_err:
                 seekmethod = False
             Case "Like"
                 ' Wildcards on both sides match the text anywhere: "ab" matches "xaby".
-                searchfilter = "[" & ComboBox1.SelectedItem & "] Like '*" & TextBox1.Text & "*'"
+                searchfilter = "[" & ComboBox1.SelectedItem & "] Like '*" & Replace(TextBox1.Text, "'", "''") & "*'"
             ' The full-width "＝" compares quoted text, while the half-width "=" below compares
             ' numbers without quotes.
             Case "＝"
-                searchfilter = "[" & ComboBox1.SelectedItem & "] = '" & TextBox1.Text & "'"
+                searchfilter = "[" & ComboBox1.SelectedItem & "] = '" & Replace(TextBox1.Text, "'", "''") & "'"
             Case "Not"
-                searchfilter = "[" & ComboBox1.SelectedItem & "] <> '" & TextBox1.Text & "'"
+                searchfilter = "[" & ComboBox1.SelectedItem & "] <> '" & Replace(TextBox1.Text, "'", "''") & "'"
             Case "="
                 searchfilter = "[" & ComboBox1.SelectedItem & "] = " & TextBox1.Text
             Case "=>"

@@ -56,8 +56,8 @@ Public Class strnum
         For i = 1 To headercount
             tmp_header(i) = header(i)
         Next i
-        ' Heading 2 matches the spinner's starting value of 2.
-        TextBox1.Text = tmp_header(2)
+        ' The spinner starts at 2, so heading 2 is shown with its type.
+        NumericUpDown1_ValueChanged(sender, e)
 
     End Sub
 

@@ -131,10 +131,10 @@ Public Class PocketDBTests
     End Sub
 
     <Fact>
-    Sub AddRowTakesTheLastKeyPlusOne()
-        Open(Data("gaps.csv", "ID,Name", "5,a", "9,b"))
+    Sub AddRowTakesTheHighestKeyPlusOne()
+        Open(Data("gaps.csv", "ID,Name", "5,a", "9,b", "8,c"))
         f.MenuItem20.PerformClick()
-        Assert.Equal({3, "00010"}, {Rows(), f.DataGrid1.Item(2, 0)})
+        Assert.Equal({4, "00010"}, {Rows(), f.DataGrid1.Item(3, 0)})
     End Sub
 
     <Fact>
@@ -226,6 +226,9 @@ Public Class PocketDBTests
 
     <Fact>
     Sub DataTypeDialogOkReloadsWithTheTypesAndCancelKeepsThem()
+        Assert.False(f.MenuItem28.Enabled)
+        Open(Data("one.csv", "ID", "1"))
+        Assert.False(f.MenuItem28.Enabled)
         Open(Data("types.csv", "ID,Name,Age", "1,bob,30"))
         f.TextBox1.Text = "kept"
         For Each caption In {"Cancel", "OK"}
@@ -238,7 +241,7 @@ Public Class PocketDBTests
             f.MenuItem28.PerformClick()
             seen.Add(f.ComboBox1.Items(2) & f.TextBox1.Text)
         Next
-        Assert.Equal({"Open", "strnum", "Agekept", "strnum", "Age*"}, seen)
+        Assert.Equal({"Open", "Open", "strnum", "Agekept", "strnum", "Age*"}, seen)
         Assert.Equal(30.0F, f.DataGrid1.Item(0, 2))
     End Sub
 
