@@ -19,12 +19,7 @@ Module Module1
         ofd.FilterIndex = 1
 
         If ofd.ShowDialog() = DialogResult.OK Then
-            Dim tempFileName As String = ofd.FileName
-            If tempFileName IsNot Nothing Then
-            Return tempFileName
-            Else
-            Return ""
-            End If
+            Return ofd.FileName
         Else
             Return ""
         End If
@@ -46,12 +41,7 @@ Module Module1
         ofd.FilterIndex = 1 - extflag
 
         If ofd.ShowDialog() = DialogResult.OK Then
-            Dim tempFileName As String = ofd.FileName
-            If tempFileName IsNot Nothing Then
-            Return tempFileName
-            Else
-            Return ""
-            End If
+            Return ofd.FileName
         Else
             Return ""
         End If
