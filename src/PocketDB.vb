@@ -634,8 +634,6 @@ pst_err:
         '行の追加
         Dim datarow As DataRow
         Dim i As Integer
-        Dim ssc As Boolean
-        ssc = False
 
         TextBox1.Text = ""
         searchfilter_old = ""
@@ -684,26 +682,20 @@ del_err:
 
     Private Sub MenuItem24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem24.Click
         '検索
-        Dim ssc As Boolean
-        ssc = False
-        kensaku(ssc)
+        kensaku(False)
 
     End Sub
 
     Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
         '絞込み
-        Dim ssc As Boolean
-        ssc = True
-        kensaku(ssc)
+        kensaku(True)
 
     End Sub
 
     Private Sub MenuItem22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
         '検索フィルタ解除
-        Dim ssc As Boolean
 
         TextBox1.Text = ""
-        ssc = False
         searchfilter_old = ""
         dtView = New DataView(dtSet.Tables("myTable"), "", "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
@@ -852,9 +844,7 @@ tc_err:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim ssc As Boolean
-        ssc = False
-        kensaku(ssc)
+        kensaku(False)
     End Sub
 
     Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
