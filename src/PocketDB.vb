@@ -233,7 +233,7 @@ license_err:
         searchfilter = ""
         searchfilter_old = ""
 
-        TextBox3.Text = "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = "　件数：" & dtView.Count & vbCrLf
 
         ProgressBar1.Value = ProgressBar1.Maximum
 
@@ -276,7 +276,7 @@ FileOpen_err:
         Dim mtitle As String
 
         msg = "ファイルの読込み中に" & Chr(10) & "エラーが発生しました" & Chr(10)
-        msg = msg & "ErrNo:" & CType(Err.Number, String)
+        msg = msg & "ErrNo:" & Err.Number
 
         mstyle = MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1
         mtitle = "FileOpen"
@@ -296,7 +296,7 @@ FileOpen_err:
         ' ones found.
         dtView = New DataView(dtSet.Tables("myTable"), "", "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
-        TextBox3.Text = searchfilter & "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = searchfilter & "　件数：" & dtView.Count & vbCrLf
         searchfilter_old = ""
 
         Dim msg As String
@@ -369,7 +369,7 @@ Save_err:
         TextBox1.Text = ""
         dtView = New DataView(dtSet.Tables("myTable"), "", "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
-        TextBox3.Text = searchfilter & "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = searchfilter & "　件数：" & dtView.Count & vbCrLf
         searchfilter_old = ""
 
         ' bools is True when the current file is tab-separated.
@@ -639,7 +639,7 @@ pst_err:
         searchfilter_old = ""
         dtView = New DataView(dtSet.Tables("myTable"), "", "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
-        TextBox3.Text = "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = "　件数：" & dtView.Count & vbCrLf
 
         On Error GoTo add_err
         datarow = dtTable.NewRow()
@@ -699,7 +699,7 @@ del_err:
         searchfilter_old = ""
         dtView = New DataView(dtSet.Tables("myTable"), "", "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
-        TextBox3.Text = "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = "　件数：" & dtView.Count & vbCrLf
 
     End Sub
 
@@ -762,7 +762,7 @@ del_err:
 
         dtView = New DataView(dtSet.Tables("myTable"), sfilter, "", DataViewRowState.CurrentRows)
         DataGrid1.DataSource = dtView
-        TextBox3.Text = TextBox3.Text & searchfilter & "　件数：" & CType(dtView.Count, String) & vbCrLf
+        TextBox3.Text = TextBox3.Text & searchfilter & "　件数：" & dtView.Count & vbCrLf
         ' The filter is kept so the next narrowing can build on it.
         searchfilter_old = sfilter
 
