@@ -275,7 +275,7 @@ FileOpen_err:
         Dim mstyle As MsgBoxStyle
         Dim mtitle As String
 
-        msg = "ファイルの読込み中に" & Chr(10) & "エラーが発生しました" & Chr(10)
+        msg = "ファイルの読込み中に" & vbLf & "エラーが発生しました" & vbLf
         msg = msg & "ErrNo:" & Err.Number
 
         mstyle = MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1
@@ -494,7 +494,7 @@ dataGrid1_err:
         Select Case e.KeyChar
 
             ' Enter moves the edit position to the next row in the same column.
-            Case ChrW(13)
+            Case ControlChars.Cr
                 hit_r = hit_r + 1
                 If numericflag(hit_c + 1) Then
                     wd = CType(DataGrid1.Item(hit_r, hit_c), String)
