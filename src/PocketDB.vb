@@ -359,7 +359,7 @@ Save_err:
 
     Private Sub MenuItem9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem9.Click
         Dim i, f As Integer
-        Dim bools As Boolean
+        Dim tabflag As Boolean
 
         Dim csvline As String
         Dim r As StreamWriter
@@ -372,15 +372,15 @@ Save_err:
         TextBox3.Text = searchfilter & "　件数：" & dtView.Count & vbCrLf
         searchfilter_old = ""
 
-        ' bools is True when the current file is tab-separated.
+        ' tabflag is True when the current file is tab-separated.
         Select Case sepmoji
             Case vbTab
-                bools = True
+                tabflag = True
             Case ","
-                bools = False
+                tabflag = False
         End Select
 
-        sfname = SaveFileName(bools)
+        sfname = SaveFileName(tabflag)
         If sfname <> "" Then
 
             ' The chosen file's extension decides the separator for the new file, which then
